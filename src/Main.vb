@@ -40,6 +40,7 @@ Public Class Main
             Dim sOriFile As String = ofdOriFile.FileName
             sFileSelCompress = sOriFile
 
+            txtFileOri.Text = File.ReadAllText(sOriFile)
             txtFileCompress.Text = String.Empty
 
             sCodeCompress = CompressFile(sOriFile, False)
@@ -52,6 +53,31 @@ Public Class Main
         End If
 
     End Sub
+
+    Protected Function CompressFile(ByVal sFilePath As String, ByVal bCompressHead As Boolean) As String
+
+        Dim sReturn As String = String.Empty
+
+        Dim sExtFile As String = Path.GetExtension(sFilePath)
+        Dim bAddLine As Boolean = False
+
+        Dim sR As StreamReader = File.OpenText(sFilePath)
+        Dim sLine As String = sR.ReadLine()
+
+        ' Lines are fed in file order; a line inside an open server block keeps its line break.
+        Do While sLine IsNot Nothing
+            sReturn = sReturn + CompressLine(sLine, sExtFile, bAddLine, bCompressHead)
+            If bAddLine Then
+                sReturn = sReturn + vbCrLf
+            End If
+            sLine = sR.ReadLine()
+        Loop
+
+        sR.Close()
+
+        Return sReturn
+
+    End Function
 
     Protected Function CompressLine(ByVal sLine As String, ByVal sExtfile As String, ByRef bAddLine As Boolean, ByVal bCompressHead As Boolean) As String
 

@@ -1,0 +1,81 @@
+''' <summary>
+''' Tests of Main's jobs. The class inherits Main to reach its Protected members; xunit makes a new
+''' instance, so a fresh form with fresh line state, for each test.
+''' </summary>
+Public Class MainTests
+    Inherits Main
+
+    Private ReadOnly sDirFinal As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())
+
+    Public Sub New()
+        Directory.CreateDirectory(sDirFinal)
+        BrideNex.My.Settings.PercorsoIniziale = Path.GetTempPath()
+        BrideNex.My.Settings.PercorsoFinale = sDirFinal
+    End Sub
+
+    <Fact>
+    Public Sub StartShowsSettingsAndIcon()
+        Dim oForm As Main = BrideNex.My.MyProject.Forms.Main
+        oForm.Show()
+
+        Assert.NotNull(oForm.Icon)
+        Assert.Equal(sDirFinal, oForm.lblPercorsoDestinazione.Text)
+        Assert.Equal(Path.GetTempPath(), oForm.ofdOriFile.InitialDirectory)
+        oForm.Close()
+    End Sub
+
+    <Fact>
+    Public Sub CompressFileJoinsLinesOfAPage()
+        Dim sPage As String = Path.Combine(sDirFinal, "page.asp")
+        File.WriteAllLines(sPage, {"<html>", "<head>", "  <title>T</title>", "</head>", "<body>",
+            "  <script type=""text/javascript"">", "    var a = 1; // uno", "  </script>",
+            "  <%", "    Dim x", "  %>", "  <p><% = x %></p>", "</body>", "</html>"})
+
+        Assert.Equal("<html><head><title>T</title></head><body><script type=""text/javascript"">" &
+            "var a = 1; /* uno*/</script><%" & vbCrLf & "Dim x" & vbCrLf & "%><p><% = x %></p></body></html>",
+            CompressFile(sPage, False))
+
+        File.WriteAllText(sPage, String.Empty)
+        Assert.Equal(String.Empty, CompressFile(sPage, True))
+    End Sub
+
+    <Fact>
+    Public Sub SaveWritesCompressedTextUnderChosenName()
+        ofdOriFile.FileName = Path.Combine(Path.GetTempPath(), "scelto.asp")
+        txtFileOri.Text = "<p>"
+        txtFileCompress.Text = "<p>uno</p>"
+
+        InvokeOnClick(btnSave, EventArgs.Empty)
+
+        Assert.Equal("<p>uno</p>", File.ReadAllText(Path.Combine(sDirFinal, "scelto.asp")))
+        Assert.Equal(String.Empty, txtFileOri.Text)
+        Assert.Equal(String.Empty, txtFileCompress.Text)
+    End Sub
+
+    <Fact>
+    Public Sub CountStringCountsOverlappingHits()
+        Assert.Equal(2, CountString("%%%", "%%"))
+        Assert.Equal(0, CountString("<p>", "<%"))
+    End Sub
+
+    <Fact>
+    Public Sub HeadLinesAreOnlyTrimmed()
+        Dim bAddLine As Boolean
+        CompressASP("<head>", bAddLine, False)
+        CompressASP("<script>", bAddLine, False)
+
+        Assert.Equal("var b; // due", CompressASP("  var b; // due  ", bAddLine, False))
+    End Sub
+
+    <Fact>
+    Public Sub BalanceOfServerTagsDecidesAddLine()
+        Dim bAddLine As Boolean
+        Dim arrLines As String() = {"<% = a %>", "<%", "<% = b %>", "Dim c", "%>", "<p>"}
+        Dim arrExpected As Boolean() = {False, True, True, True, False, False}
+
+        For iLoop As Integer = 0 To arrLines.Length - 1
+            CompressASP(arrLines(iLoop), bAddLine, False)
+            Assert.Equal(arrExpected(iLoop), bAddLine)
+        Next
+    End Sub
+End Class
