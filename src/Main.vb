@@ -61,6 +61,16 @@ Public Class Main
         Dim sExtFile As String = Path.GetExtension(sFilePath)
         Dim bAddLine As Boolean = False
 
+        ' Each file starts outside the head, scripts and server blocks, whatever the last file left open.
+        bStartHead = False
+        bEndHead = True
+        bStartAsp = False
+        bEndAsp = True
+        bStartJavaScript = False
+        bEndJavaScript = True
+        bStartCss = False
+        bEndCss = True
+
         Dim sR As StreamReader = File.OpenText(sFilePath)
         Dim sLine As String = sR.ReadLine()
 
@@ -139,10 +149,11 @@ Public Class Main
 
                 'Prendo in considerazione anche le righe di codice commentate->con questo process arriva alla pagina cosi commentata alla pagina HTML
                 Dim sSearchCStyle As String = "//"
-                Dim sPosTagOpen As String = InStr(sTempLine, sSearchCStyle)
+                ' The comment starts at the first "//" outside quotes, so a URL in a string stays as it is.
+                Dim mComment As Match = Regex.Match(sTempLine, "^(?:[^""'/\\]|\\.|""(?:[^""\\]|\\.)*""|'(?:[^'\\]|\\.)*'|/(?!/))*" + sSearchCStyle)
 
-                If sPosTagOpen > 0 Then
-                    sTempLine = sTempLine.Replace(sSearchCStyle, "/*")
+                If mComment.Success Then
+                    sTempLine = sTempLine.Substring(0, mComment.Length - 2) + "/*" + sTempLine.Substring(mComment.Length)
                     sTempLine = sTempLine + "*/"
                 End If
             Else
@@ -245,19 +256,21 @@ Public Class Main
 
         ' Name only, without folder, so the output keeps the input name under PercorsoFinale.
         ' File.CreateText overwrites an existing file.
-        Dim sFileName As String = ofdOriFile.SafeFileName
+        Dim sFileName As String = Path.GetFileName(sFileSelCompress)
         Dim sPathFinal As String = My.Settings.PercorsoFinale + "\" + sFileName
         Dim sFileCompress As String = txtFileCompress.Text
 
         Try
-            Dim sW As StreamWriter = File.CreateText(sPathFinal)
-            sW.Write(sFileCompress)
-            sW.Close()
+            Using sW As StreamWriter = File.CreateText(sPathFinal)
+                sW.Write(sFileCompress)
+            End Using
 
             txtFileCompress.Text = String.Empty
             txtFileOri.Text = String.Empty
+            sFileSelCompress = String.Empty
 
         Catch ex As Exception
+            MsgBox(ex.Message)
 
         End Try
 
@@ -297,9 +310,9 @@ Public Class Main
 
                         'Scrittura file compresso
                         Dim sFileNameComp As String = My.Settings.PercorsoFinale + "\" + item.Name
-                        Dim sW As StreamWriter = File.CreateText(sFileNameComp)
-                        sW.Write(sCompress)
-                        sW.Close()
+                        Using sW As StreamWriter = File.CreateText(sFileNameComp)
+                            sW.Write(sCompress)
+                        End Using
 
                         txtFileCompress.Text = txtFileCompress.Text + vbCrLf + item.Name
                         ' Runs on the UI thread, so each file adds half a second, e.g. 20 files

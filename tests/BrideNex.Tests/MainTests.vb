@@ -27,12 +27,18 @@ Public Class MainTests
     <Fact>
     Public Sub CompressFileJoinsLinesOfAPage()
         Dim sPage As String = Path.Combine(sDirFinal, "page.asp")
+        ' A file left inside the head must not change how the next file is compressed.
+        File.WriteAllLines(sPage, {"<html>", "<head>"})
+        CompressFile(sPage, False)
+        File.WriteAllLines(sPage, {"<script>", "a(); // uno", "b();"})
+        Assert.Equal("<script>a(); /* uno*/b();", CompressFile(sPage, False))
+
         File.WriteAllLines(sPage, {"<html>", "<head>", "  <title>T</title>", "</head>", "<body>",
-            "  <script type=""text/javascript"">", "    var a = 1; // uno", "  </script>",
+            "  <script type=""text/javascript"">", "    var a = ""http://x""; // uno", "  </script>",
             "  <%", "    Dim x", "  %>", "  <p><% = x %></p>", "</body>", "</html>"})
 
         Assert.Equal("<html><head><title>T</title></head><body><script type=""text/javascript"">" &
-            "var a = 1; /* uno*/</script><%" & vbCrLf & "Dim x" & vbCrLf & "%><p><% = x %></p></body></html>",
+            "var a = ""http://x""; /* uno*/</script><%" & vbCrLf & "Dim x" & vbCrLf & "%><p><% = x %></p></body></html>",
             CompressFile(sPage, False))
 
         File.WriteAllText(sPage, String.Empty)
@@ -41,7 +47,7 @@ Public Class MainTests
 
     <Fact>
     Public Sub SaveWritesCompressedTextUnderChosenName()
-        ofdOriFile.FileName = Path.Combine(Path.GetTempPath(), "scelto.asp")
+        sFileSelCompress = Path.Combine(Path.GetTempPath(), "scelto.asp")
         txtFileOri.Text = "<p>"
         txtFileCompress.Text = "<p>uno</p>"
 
@@ -50,6 +56,26 @@ Public Class MainTests
         Assert.Equal("<p>uno</p>", File.ReadAllText(Path.Combine(sDirFinal, "scelto.asp")))
         Assert.Equal(String.Empty, txtFileOri.Text)
         Assert.Equal(String.Empty, txtFileCompress.Text)
+
+        ' A missing destination folder keeps the text and shows a message, closed here by a timer.
+        BrideNex.My.Settings.PercorsoFinale = Path.Combine(sDirFinal, "manca")
+        sFileSelCompress = Path.Combine(Path.GetTempPath(), "scelto.asp")
+        txtFileCompress.Text = "<p>due</p>"
+        Dim oDialog As Form = Nothing
+        Dim tmrDialog As New Timer With {.Interval = 200, .Enabled = True}
+        AddHandler tmrDialog.Tick, Sub()
+                                       oDialog = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f IsNot Me)
+                                       If oDialog IsNot Nothing Then
+                                           tmrDialog.Stop()
+                                           oDialog.Close()
+                                       End If
+                                   End Sub
+
+        InvokeOnClick(btnSave, EventArgs.Empty)
+        tmrDialog.Dispose()
+
+        Assert.NotNull(oDialog)
+        Assert.Equal("<p>due</p>", txtFileCompress.Text)
     End Sub
 
     <Fact>
