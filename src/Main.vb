@@ -71,19 +71,18 @@ Public Class Main
         bStartCss = False
         bEndCss = True
 
-        Dim sR As StreamReader = File.OpenText(sFilePath)
-        Dim sLine As String = sR.ReadLine()
+        Using sR As StreamReader = File.OpenText(sFilePath)
+            Dim sLine As String = sR.ReadLine()
 
-        ' Lines are fed in file order; a line inside an open server block keeps its line break.
-        Do While sLine IsNot Nothing
-            sReturn = sReturn + CompressLine(sLine, sExtFile, bAddLine, bCompressHead)
-            If bAddLine Then
-                sReturn = sReturn + vbCrLf
-            End If
-            sLine = sR.ReadLine()
-        Loop
-
-        sR.Close()
+            ' Lines are fed in file order; a line inside an open server block keeps its line break.
+            Do While sLine IsNot Nothing
+                sReturn = sReturn + CompressLine(sLine, sExtFile, bAddLine, bCompressHead)
+                If bAddLine Then
+                    sReturn = sReturn + vbCrLf
+                End If
+                sLine = sR.ReadLine()
+            Loop
+        End Using
 
         Return sReturn
 
