@@ -90,18 +90,10 @@ Public Class Main
 
     Protected Function CompressLine(ByVal sLine As String, ByVal sExtfile As String, ByRef bAddLine As Boolean, ByVal bCompressHead As Boolean) As String
 
-        Dim sReturn As String = String.Empty
-
-
-        sReturn = CompressASP(sLine, bAddLine, bCompressHead)
-
-
-        Return sReturn
+        Return CompressASP(sLine, bAddLine, bCompressHead)
 
     End Function
     Protected Function CompressASP(ByVal sLine As String, ByRef bAddLine As Boolean, ByVal bCompressHead As Boolean) As String
-
-        Dim sReturn As String = String.Empty
 
         Dim sTempLine As String = sLine.Trim()
         ' Reset on every call, so the caller sees only whether this line lies inside an open
@@ -214,9 +206,7 @@ Public Class Main
         End If
 
 
-        sReturn = sTempLine
-
-        Return sReturn
+        Return sTempLine
 
     End Function
 
@@ -227,14 +217,12 @@ Public Class Main
 
         Dim indexStart As Integer = 0
 
-        Dim index As Integer = 0
-        Dim lenString As Integer = sString.Length
         Dim iPosFound As Integer
 
         ' Each hit moves the search start only one character forward, so overlapping matches
         ' count, e.g. "%%%" holds "%%" twice. The loop runs at most length + 1 times, which also
         ' caps the count.
-        For iLoop As Integer = index To lenString
+        For iLoop As Integer = 0 To sString.Length
 
             iPosFound = sString.IndexOf(sSearch, indexStart)
 
