@@ -168,8 +168,6 @@ Public Class Main
 
                 If bStartAsp And (Not bEndAsp) Then
                     bAddLine = True
-                Else
-
                 End If
 
             End If
