@@ -88,7 +88,7 @@ Public Class Main
 
     End Function
 
-    Protected Function CompressLine(ByVal sLine As String, ByVal sExtfile As String, ByRef bAddLine As Boolean, ByVal bCompressHead As Boolean) As String
+    Protected Function CompressLine(ByVal sLine As String, ByVal sExtFile As String, ByRef bAddLine As Boolean, ByVal bCompressHead As Boolean) As String
 
         Return CompressASP(sLine, bAddLine, bCompressHead)
 
@@ -277,7 +277,7 @@ Public Class Main
                 Dim sCompress As String
                 Dim sFilePath As String
 
-                For Each item As System.IO.FileInfo In arrFiles
+                For Each item As FileInfo In arrFiles
                     sFilePath = item.FullName
                     sExtFile = item.Extension
 
@@ -303,7 +303,7 @@ Public Class Main
                         ' Runs on the UI thread, so each file adds half a second, e.g. 20 files
                         ' take at least 10 seconds, and the form is not repainted until the loop
                         ' ends.
-                        Threading.Thread.Sleep((500))
+                        Threading.Thread.Sleep(500)
 
                     End If
 
