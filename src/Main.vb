@@ -144,7 +144,7 @@ Public Class Main
                 Dim mComment As Match = Regex.Match(sTempLine, "^(?:[^""'/\\]|\\.|""(?:[^""\\]|\\.)*""|'(?:[^'\\]|\\.)*'|/(?!/))*" + sSearchCStyle)
 
                 If mComment.Success Then
-                    sTempLine = sTempLine.Substring(0, mComment.Length - 2) + "/*" + sTempLine.Substring(mComment.Length)
+                    sTempLine = sTempLine.Substring(0, mComment.Length - sSearchCStyle.Length) + "/*" + sTempLine.Substring(mComment.Length)
                     sTempLine = sTempLine + "*/"
                 End If
             Else
